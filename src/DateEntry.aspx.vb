@@ -49,6 +49,8 @@ Public Class WebForm1
 
 
     Private Sub lbtnSummarize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbtnSummarize.Click
+        ' The validators also run on the server, so an entry they reject stays on this form.
+        If Not Page.IsValid Then Exit Sub
         ' Only a leading run of filled boxes counts. Names in boxes 1 and 3 give 1, and a name
         ' only in box 2 gives 0.
         Dim attends As Integer = 0

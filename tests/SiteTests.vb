@@ -57,6 +57,15 @@ Public Class SiteTests
         Assert.EndsWith(" you are scheduled at the Meeting" & joined & ".", SummaryOf(Summarize(Open(), "Meeting", attend1, attend2, attend3)))
     End Sub
 
+    <Theory>
+    <InlineData("", "Ann", "Enter an event.")>
+    <InlineData("Meeting", "1Ann", "A name begins with a letter.")>
+    Public Sub SummarizeChecksTheEntryOnTheServer(evt As String, attend1 As String, message As String)
+        Dim page = Summarize(Open(), evt, attend1, "", "")
+        Assert.DoesNotContain("lblSummary", page)
+        Assert.Contains(message, page)
+    End Sub
+
     <Fact>
     Public Sub NewEntryShowsTheEmptyFormAndTheNextEntryReadsOnlyItsNames()
         Dim page = Click(Summarize(Open(), "Picnic", "Ann", "Bob", "Cy"), "lbtnNew")
