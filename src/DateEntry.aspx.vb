@@ -54,10 +54,6 @@ Public Class WebForm1
         ' Only a leading run of filled boxes counts. Names in boxes 1 and 3 give 1, and a name
         ' only in box 2 gives 0.
         Dim attends As Integer = 0
-        Dim strEvent As String = txtEvent.Text
-        ' CStr formats the date with the server's current culture, and this text is what the
-        ' summary shows.
-        Dim strTime As String = CStr(calCurrent.SelectedDate)
         ' A box counts as empty only when its text is "", so a box holding only spaces counts as a
         ' name.
         If txtAttend1.Text <> "" Then
@@ -74,8 +70,10 @@ Public Class WebForm1
         End If
         ' Att keys are written only for counted boxes, so Count must match them. Counter reads no
         ' Att key beyond Count.
-        Session("Event") = strEvent
-        Session("Time") = strTime
+        Session("Event") = txtEvent.Text
+        ' CStr formats the date with the server's current culture, and this text is what the
+        ' summary shows.
+        Session("Time") = CStr(calCurrent.SelectedDate)
         Session("Count") = attends
         ' Transfer runs Counter.aspx in this same request, so the values set above are already in
         ' the session when it loads.
